@@ -1,0 +1,3 @@
+Public Class TypeTimeSheetReport
+    Public Property [DateTime] As DateTime
+End Class
