@@ -8,6 +8,10 @@ Public Class AccountResponse
     Public PublicID As String
 
 End Class
+Public Class _CheckLoginReply
+    Public Property Result As Boolean
+    Public Property PublicID As String
+End Class
 
 ''' <summary>
 ''' Lower-case names match the JSON keys of the IP lookup reply. Binding by name needs them kept.
