@@ -181,6 +181,41 @@ Public Module CommonMethods
     End Function
 #End Region
 
+#Region "Настройки"
+    ''' <summary>
+    ''' Читает настройки сервера, записанные DataContractSerializer; Nothing, если файл не
+    ''' прочитан.
+    ''' </summary>
+    Public Function LoadServerSettings(ByVal FileName As String) As _ServerSettings
+        Try
+            Dim dcs As New Runtime.Serialization.DataContractSerializer(GetType(_ServerSettings))
+            Using reader As XmlReader = XmlReader.Create(FileName)
+                Return DirectCast(dcs.ReadObject(reader), _ServerSettings)
+            End Using
+        Catch
+            Return Nothing
+        End Try
+    End Function
+#End Region
+
+#Region "Сеть"
+    ''' <summary>
+    ''' Тело ответа на GET-запрос в виде текста. При ошибке возвращает "", а с ThrowOnError
+    ''' передаёт исключение вызывающему.
+    ''' </summary>
+    Public Function DownloadAsync(ByVal URL As String, ByVal ThrowOnError As Boolean) As String
+        Try
+            Using w As New WebClient
+                w.Encoding = Encoding.UTF8
+                Return w.DownloadStringTaskAsync(URL).GetAwaiter.GetResult
+            End Using
+        Catch
+            If ThrowOnError Then Throw
+            Return ""
+        End Try
+    End Function
+#End Region
+
 #Region "Статистика"
     ''' <summary>
     ''' Группы аккаунта из столбца AccountSettings.Groups: список _Group, записанный
@@ -218,7 +253,7 @@ Public Module CommonMethods
 End Module
 
 ''' <summary>
-''' Журнал: дописывает строки с датой в файл, из любого потока.
+''' Журнал: создаёт файл и дописывает в него строки с датой, из любого потока.
 ''' </summary>
 Public Class MainLog
     Private ReadOnly _Path As String
@@ -226,6 +261,7 @@ Public Class MainLog
 
     Public Sub New(ByVal Path As String)
         _Path = Path
+        IO.File.AppendAllText(_Path, "")
     End Sub
 
     Public Sub Write(ByVal Text As String)

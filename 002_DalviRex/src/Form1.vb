@@ -43,19 +43,19 @@ Public Class Form1
         Else
             If RServerSettings IsNot Nothing Then
                 Select Case RServerSettings.TimeMode
-                    Case common._RServerSettings._RServerTimeMode.AllTime
+                    Case common._ServerSettings._RServerTimeMode.AllTime
                         TimeModeAllTime.CheckState = CheckState.Checked
-                    Case common._RServerSettings._RServerTimeMode.Custom
+                    Case common._ServerSettings._RServerTimeMode.CustomTime
                         TimeModeCustom.CheckState = CheckState.Checked
                 End Select
                 txtOCRParams.Text = RServerSettings.OCRTesseractParams
 
                 Select Case RServerSettings.OCRMode
-                    Case common._RServerSettings._RServerOCRMode.Tesseract
+                    Case common._ServerSettings._RServerOCRMode.Tesseract
                         RadioOCRTesseract.CheckState = CheckState.Checked
-                    Case common._RServerSettings._RServerOCRMode.ABBYY
+                    Case common._ServerSettings._RServerOCRMode.ABBYY
                         RadioOCRAbbyy.CheckState = CheckState.Checked
-                    Case common._RServerSettings._RServerOCRMode.Disabled
+                    Case common._ServerSettings._RServerOCRMode.Disabled
                         RadioOCRDisabled.CheckState = CheckState.Checked
                 End Select
 
@@ -74,11 +74,11 @@ Public Class Form1
                 txtAbbyyPassword.Text = RServerSettings.AbbyyPassword
 
                 Select Case RServerSettings.ARMode
-                    Case common._RServerSettings._RServerARMode.Wit_Ai
+                    Case common._ServerSettings._RServerARMode.Wit_Ai
                         RadioARModeWit.CheckState = CheckState.Checked
-                    Case common._RServerSettings._RServerARMode.Yandex
+                    Case common._ServerSettings._RServerARMode.Yandex
                         RadioARModeYandex.CheckState = CheckState.Checked
-                    Case common._RServerSettings._RServerARMode.Disabled
+                    Case common._ServerSettings._RServerARMode.Disabled
                         RadioARModeDisabled.CheckState = CheckState.Checked
                 End Select
                 txtWitAiToken.Text = RServerSettings.Wit_Ai_Token
@@ -97,28 +97,28 @@ Public Class Form1
             Me.BeginInvoke(d)
         Else
             If RServerSettings Is Nothing Then
-                RServerSettings = New common._RServerSettings
+                RServerSettings = New common._ServerSettings
             End If
             ' Each mode group is read one radio at a time. If none is checked, the previous mode
             ' stays. If several are checked, the last check in code order wins.
             If TimeModeAllTime.CheckState = CheckState.Checked Then
-                RServerSettings.TimeMode = common._RServerSettings._RServerTimeMode.AllTime
+                RServerSettings.TimeMode = common._ServerSettings._RServerTimeMode.AllTime
             End If
             If TimeModeCustom.CheckState = CheckState.Checked Then
-                RServerSettings.TimeMode = common._RServerSettings._RServerTimeMode.Custom
+                RServerSettings.TimeMode = common._ServerSettings._RServerTimeMode.CustomTime
             End If
 
             If RadioOCRTesseract.CheckState = CheckState.Checked Then
-                RServerSettings.OCRMode = common._RServerSettings._RServerOCRMode.Tesseract
+                RServerSettings.OCRMode = common._ServerSettings._RServerOCRMode.Tesseract
             End If
             ' The Tesseract parameters are stored whatever OCR mode is chosen.
             RServerSettings.OCRTesseractParams = txtOCRParams.Text
 
             If RadioOCRAbbyy.CheckState = CheckState.Checked Then
-                RServerSettings.OCRMode = common._RServerSettings._RServerOCRMode.ABBYY
+                RServerSettings.OCRMode = common._ServerSettings._RServerOCRMode.ABBYY
             End If
             If RadioOCRDisabled.CheckState = CheckState.Checked Then
-                RServerSettings.OCRMode = common._RServerSettings._RServerOCRMode.Disabled
+                RServerSettings.OCRMode = common._ServerSettings._RServerOCRMode.Disabled
             End If
 
             ' Only hour and minute are kept; seconds and date are dropped. An empty picker makes
@@ -135,13 +135,13 @@ Public Class Form1
             RServerSettings.AbbyyPassword = txtAbbyyPassword.Text
 
             If RadioARModeWit.CheckState = CheckState.Checked Then
-                RServerSettings.ARMode = common._RServerSettings._RServerARMode.Wit_Ai
+                RServerSettings.ARMode = common._ServerSettings._RServerARMode.Wit_Ai
             End If
             If RadioARModeYandex.CheckState = CheckState.Checked Then
-                RServerSettings.ARMode = common._RServerSettings._RServerARMode.Yandex
+                RServerSettings.ARMode = common._ServerSettings._RServerARMode.Yandex
             End If
             If RadioARModeDisabled.CheckState = CheckState.Checked Then
-                RServerSettings.ARMode = common._RServerSettings._RServerARMode.Disabled
+                RServerSettings.ARMode = common._ServerSettings._RServerARMode.Disabled
             End If
 
             RServerSettings.Wit_Ai_Token = txtWitAiToken.Text
@@ -424,7 +424,7 @@ Public Class Form1
 
     Private Sub RadButton2_Click_1(sender As Object, e As EventArgs) Handles RadButton2.Click
         ' Reloads from the XML file and discards any edits not yet saved.
-        RServerSettings = CommonMethods.OCRLoadServerSettings(GetAppDataPath() & "\RServerSettings.xml")
+        RServerSettings = CommonMethods.LoadServerSettings(GetAppDataPath() & "\RServerSettings.xml")
         ShowServerSettings()
     End Sub
 End Class

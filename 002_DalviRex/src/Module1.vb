@@ -9,7 +9,7 @@ Imports Telerik.WinControls
 
 Module Module1
 
-    Public RServerSettings As _RServerSettings = New _RServerSettings
+    Public RServerSettings As _ServerSettings = New _ServerSettings
 
     Public Sub ApplyTheme(ByVal frm As Form)
         ' Set the theme resolution suitable to the requested theme.
@@ -88,7 +88,7 @@ Module Module1
                 ' settings. Later starts take the load branch instead.
                 Module1.OCRSaveServerSettings(GetAppDataPath() + "\RServerSettings.xml", RServerSettings)
             Else
-                RServerSettings = common.CommonMethods.OCRLoadServerSettings(GetAppDataPath() + "\RServerSettings.xml")
+                RServerSettings = common.CommonMethods.LoadServerSettings(GetAppDataPath() + "\RServerSettings.xml")
             End If
 
 
@@ -108,7 +108,7 @@ Module Module1
 
     End Sub
 
-    Public Sub OCRSaveServerSettings(ByVal fName As String, ByVal SR As common._RServerSettings)
+    Public Sub OCRSaveServerSettings(ByVal fName As String, ByVal SR As common._ServerSettings)
         Try
 
             Dim writer As TextWriter = New common.Utf8StringWriter()
