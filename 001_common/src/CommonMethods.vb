@@ -207,7 +207,7 @@ Public Module CommonMethods
         Try
             Using w As New WebClient
                 w.Encoding = Encoding.UTF8
-                Return w.DownloadStringTaskAsync(URL).GetAwaiter.GetResult
+                Return w.DownloadString(URL)
             End Using
         Catch
             If ThrowOnError Then Throw

@@ -2,8 +2,9 @@
 
 ''' <summary>
 ''' Starts the program as users do (Module1.main) and acts on the open window from a Windows Forms
-''' timer, which ticks inside the modal loop. Message boxes are read and closed the same way.
-''' A data folder already there is set aside for the test and put back afterwards.
+''' timer; message boxes are read and closed by the same timer. A data folder already there is set
+''' aside for the test and put back afterwards. The program reads its sample files from
+''' Application.StartupPath, here the test host's folder, so they are copied there for the test.
 ''' </summary>
 Public Class FormRunner
     Implements IDisposable
@@ -11,14 +12,21 @@ Public Class FormRunner
     Public Shared ReadOnly DataPath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "/SPMOCRServer"
     Public Shared ReadOnly OldPath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "/SOLLAZAServer"
     Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly Samples As New List(Of String)
 
     Public Sub New()
         For Each p In {DataPath, OldPath}
             If Directory.Exists(p) Then Directory.Move(p, p & ".test-saved")
         Next
+        For Each Name In {"ocr-test.png", "ar-test.mp3", "ar-test.wav"}
+            Dim Target = Path.Combine(Application.StartupPath, Name)
+            If File.Exists(Target) Then Continue For
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, Name), Target)
+            Samples.Add(Target)
+        Next
     End Sub
 
-    ''' <summary>Runs main; Act gets the window and the runner, and the window closes after it.</summary>
+    ''' <summary>Runs main; Act gets the window, and the window closes after it.</summary>
     Public Sub Run(ByVal Act As Action(Of Form1))
         Module1.RServerSettings = New _ServerSettings
         Dim Failure As Exception = Nothing
@@ -27,7 +35,7 @@ Public Class FormRunner
         AddHandler Timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
                                        If TypeOf f Is Form1 Then Continue For
-                                       Messages.Add(String.Join(vbLf, AllTexts(f)))
+                                       Messages.Add(MessageText(f))
                                        f.Close()
                                        Return
                                    Next
@@ -35,12 +43,16 @@ Public Class FormRunner
                                    Dim Main As Form1 = Application.OpenForms.OfType(Of Form1).FirstOrDefault
                                    If Main Is Nothing OrElse Not Main.Visible Then Return
                                    Done = True
-                                   Try
-                                       Act(Main)
-                                   Catch ex As Exception
-                                       Failure = ex
-                                   End Try
-                                   Main.Close()
+                                   ' Acts outside the tick, so that the timer goes on ticking while a
+                                   ' message box is open.
+                                   Main.BeginInvoke(Sub()
+                                                        Try
+                                                            Act(Main)
+                                                        Catch ex As Exception
+                                                            Failure = ex
+                                                        End Try
+                                                        Main.Close()
+                                                    End Sub)
                                End Sub
         Timer.Start()
         Try
@@ -53,8 +65,11 @@ Public Class FormRunner
         Assert.True(Done, "Form1 did not open")
     End Sub
 
-    Private Shared Function AllTexts(ByVal c As Control) As IEnumerable(Of String)
-        Return c.Controls.Cast(Of Control).Where(Function(x) x.Text <> "" AndAlso Not TypeOf x Is Button).Select(Function(x) x.Text).Concat(c.Controls.Cast(Of Control).SelectMany(Function(x) AllTexts(x)))
+    ''' <summary>Mono's message box draws its text itself and keeps it in a private field.</summary>
+    Private Shared Function MessageText(ByVal f As Form) As String
+        Dim Field = f.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly).
+            FirstOrDefault(Function(x) x.FieldType Is GetType(String) AndAlso x.Name.ToLower.Contains("text"))
+        Return If(Field Is Nothing, f.Text, CStr(Field.GetValue(f)))
     End Function
 
     Public Shared Sub SaveSettings(ByVal Settings As _ServerSettings)
@@ -67,5 +82,6 @@ Public Class FormRunner
             If Directory.Exists(p) Then Directory.Delete(p, True)
             If Directory.Exists(p & ".test-saved") Then Directory.Move(p & ".test-saved", p)
         Next
+        Samples.ForEach(Sub(f) File.Delete(f))
     End Sub
 End Class
