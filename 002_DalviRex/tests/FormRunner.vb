@@ -66,7 +66,7 @@ Public Class FormRunner
     End Sub
 
     ''' <summary>Mono's message box draws its text itself and keeps it in a private field.</summary>
-    Private Shared Function MessageText(ByVal f As Form) As String
+    Public Shared Function MessageText(ByVal f As Form) As String
         Dim Field = f.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly).
             FirstOrDefault(Function(x) x.FieldType Is GetType(String) AndAlso x.Name.ToLower.Contains("text"))
         Return If(Field Is Nothing, f.Text, CStr(Field.GetValue(f)))
