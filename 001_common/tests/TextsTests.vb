@@ -80,6 +80,7 @@ Public Class TextsTests
         Dim Row As New ListviewProductivity With {.TotalTime = 90061, .ActiveTime = 59}
         Assert.Equal("25:01:01", Row.TotalTimeString)
         Assert.Equal("00:00:59", Row.ActiveTimeString)
+        Assert.Equal(New TimeSpan(1, 0, 5), New ListviewDashboardGroups With {.ActiveTime = 3605}.ActiveTimeString)
         Dim Formatter As New ChartProductivityYAxisFormatter
         Assert.Equal("01:01:01", String.Format(Formatter, "{0}", 3661.0))
     End Sub
