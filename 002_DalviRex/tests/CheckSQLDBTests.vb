@@ -5,12 +5,7 @@ Public Class CheckSQLDBTests
         Assert.True(Module1.CheckSQLDB("127.0.0.1", "SPRUTDB", "sa", "Stand-in-Pass1"))
         Dim Messages As New List(Of String)
         Using Timer As New Timer With {.Interval = 200}
-            AddHandler Timer.Tick, Sub()
-                                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                           Messages.Add(FormRunner.MessageText(f))
-                                           f.Close()
-                                       Next
-                                   End Sub
+            AddHandler Timer.Tick, Sub() FormRunner.CloseMessage(Messages)
             Timer.Start()
             Assert.False(Module1.CheckSQLDB("127.0.0.1", "SPRUTDB", "sa", "wrong"))
             Assert.False(Module1.CheckSQLDB("127.0.0.1", "NODB", "sa", "Stand-in-Pass1"))

@@ -33,13 +33,7 @@ Public Class FormRunner
         Dim Done As Boolean = False
         Dim Timer As New Timer With {.Interval = 200}
         AddHandler Timer.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
-                                       If TypeOf f Is Form1 Then Continue For
-                                       Messages.Add(MessageText(f))
-                                       f.Close()
-                                       Return
-                                   Next
-                                   If Done Then Return
+                                   If CloseMessage(Messages) OrElse Done Then Return
                                    Dim Main As Form1 = Application.OpenForms.OfType(Of Form1).FirstOrDefault
                                    If Main Is Nothing OrElse Not Main.Visible Then Return
                                    Done = True
@@ -65,8 +59,17 @@ Public Class FormRunner
         Assert.True(Done, "Form1 did not open")
     End Sub
 
+    ''' <summary>Reads and closes an open message box, if there is one.</summary>
+    Public Shared Function CloseMessage(ByVal Messages As List(Of String)) As Boolean
+        Dim Box As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) Not TypeOf f Is Form1)
+        If Box Is Nothing Then Return False
+        Messages.Add(MessageText(Box))
+        Box.Close()
+        Return True
+    End Function
+
     ''' <summary>Mono's message box draws its text itself and keeps it in a private field.</summary>
-    Public Shared Function MessageText(ByVal f As Form) As String
+    Private Shared Function MessageText(ByVal f As Form) As String
         Dim Field = f.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly).
             FirstOrDefault(Function(x) x.FieldType Is GetType(String) AndAlso x.Name.ToLower.Contains("text"))
         Return If(Field Is Nothing, f.Text, CStr(Field.GetValue(f)))

@@ -134,9 +134,9 @@ def main():
     https.socket = ctx.wrap_socket(https.socket, server_side=True)
     port = int(os.environ.get("MONITOR_PORT", DATA["monitor_port"]))
     http = ThreadingHTTPServer(("127.0.0.1", port), Handler)
-    for host in ("127.0.0.1:%d" % port, "127.0.0.1", "localhost:%d" % port, "localhost"):
-        ROUTES[(host.split(":")[0], "GET", "/MonitorServer")] = monitor
-        ROUTES[(host.split(":")[0], "GET", "/MonitorServer/")] = monitor
+    for host in ("127.0.0.1", "localhost"):
+        ROUTES[(host, "GET", "/MonitorServer")] = monitor
+        ROUTES[(host, "GET", "/MonitorServer/")] = monitor
     threading.Thread(target=http.serve_forever, daemon=True).start()
     print("cloud stand-in: https 127.0.0.1:443, monitor http 127.0.0.1:%d" % port, flush=True)
     https.serve_forever()

@@ -7,8 +7,9 @@ that encryption is not supported; LOGIN7 is checked against the logins and datab
 sqlserver.json beside this file. SQL batches and RPC calls of sp_executesql run after the T-SQL
 that the project uses is translated for SQLite: GETDATE(), GETUTCDATE(), DATEADD, CAST(x AS Date),
 TOP n, IDENTITY columns, NVARCHAR(MAX), dbo. names. Dates are kept as text 'YYYY-MM-DD' and
-datetimes as 'YYYY-MM-DD HH:MM:SS.fff'; results are typed from their values (int, bigint, float,
-datetime, date, nvarchar). Errors go back as ERROR tokens.
+datetimes as 'YYYY-MM-DD HH:MM:SS.fff'; results are typed from their values (int, bigint,
+datetime, date, nvarchar). Parameters may be int, bit, datetime, nvarchar or NULL. Errors go back
+as ERROR tokens.
 """
 import json, os, re, socketserver, sqlite3, struct, sys, threading
 from datetime import datetime, date, timedelta, timezone
@@ -48,8 +49,7 @@ def parse_dt(s):
 
 
 UNITS = {"dd": "days", "d": "days", "day": "days", "hh": "hours", "hour": "hours", "mi": "minutes", "n": "minutes",
-         "minute": "minutes", "ss": "seconds", "s": "seconds", "second": "seconds", "ms": "milliseconds",
-         "millisecond": "milliseconds", "wk": "weeks", "ww": "weeks", "week": "weeks"}
+         "minute": "minutes", "ss": "seconds", "s": "seconds", "second": "seconds"}
 
 
 def f_dateadd(unit, n, value):
@@ -57,16 +57,9 @@ def f_dateadd(unit, n, value):
         return None
     base = parse_dt(value)
     unit = unit.lower()
-    if unit in ("mm", "m", "month", "yy", "yyyy", "year"):
-        months = int(n) * (12 if unit.startswith("y") else 1)
-        y, m = divmod(base.month - 1 + months, 12)
-        last = [31, 29 if (base.year + y) % 4 == 0 and ((base.year + y) % 100 or (base.year + y) % 400 == 0) else 28,
-                31, 30, 31, 30, 31, 31, 30, 31, 30, 31][m]
-        result = base.replace(year=base.year + y, month=m + 1, day=min(base.day, last))
-    elif unit in UNITS:
-        result = base + timedelta(**{UNITS[unit]: int(n)})
-    else:
+    if unit not in UNITS:
         raise SqlError("'%s' is not a recognized dateadd option." % unit, 155, 15)
+    result = base + timedelta(**{UNITS[unit]: int(n)})
     return result.strftime("%Y-%m-%d") if D_RE.match(str(value).strip()) else fmt_dt(result)
 
 
@@ -119,7 +112,7 @@ def translate_casts(sql):
         for i, c in enumerate(inner):
             depth += c == "("
             depth -= c == ")"
-            if depth == 0 and re.match(r"\s+AS\s+", inner[i:], re.I) and inner[i - 1:i] not in ("",):
+            if depth == 0 and re.match(r"\s+AS\s+", inner[i:], re.I) and i > 0:
                 split = i
         if split is None:
             raise SqlError("Incorrect syntax near 'CAST'.", 102, 15)
@@ -239,14 +232,10 @@ def typed_column(values):
     vals = [v for v in values if v is not None]
     if vals and all(isinstance(v, int) for v in vals):
         return "bigint" if any(v > 2147483647 or v < -2147483648 for v in vals) else "int"
-    if vals and all(isinstance(v, (int, float)) for v in vals):
-        return "float"
     if vals and all(isinstance(v, str) and DT_RE.match(v) for v in vals):
         return "datetime"
     if vals and all(isinstance(v, str) and D_RE.match(v) for v in vals):
         return "date"
-    if vals and all(isinstance(v, bytes) for v in vals):
-        return "varbinary"
     if not vals:
         return "int"
     return "nvarchar_max" if any(len(str(v)) > 4000 for v in vals) else "nvarchar"
@@ -260,14 +249,10 @@ def colmetadata(names, types):
             out += bytes([0x26, 4])
         elif t == "bigint":
             out += bytes([0x26, 8])
-        elif t == "float":
-            out += bytes([0x6D, 8])
         elif t == "datetime":
             out += bytes([0x6F, 8])
         elif t == "date":
             out += bytes([0x28])
-        elif t == "varbinary":
-            out += bytes([0xA5]) + struct.pack("<H", 0xFFFF)
         elif t == "nvarchar_max":
             out += bytes([0xE7]) + struct.pack("<H", 0xFFFF) + COLLATION
         else:
@@ -286,8 +271,6 @@ def value(t, v):
     if t in ("int", "bigint"):
         n = 4 if t == "int" else 8
         return b"\x00" if v is None else bytes([n]) + int(v).to_bytes(n, "little", signed=True)
-    if t == "float":
-        return b"\x00" if v is None else b"\x08" + struct.pack("<d", float(v))
     if t == "datetime":
         if v is None:
             return b"\x00"
@@ -297,8 +280,6 @@ def value(t, v):
         return b"\x08" + struct.pack("<iI", days, round(ms * 300 / 1000))
     if t == "date":
         return b"\x00" if v is None else b"\x03" + (parse_dt(v).date() - date(1, 1, 1)).days.to_bytes(3, "little")
-    if t == "varbinary":
-        return plp(v)
     if t == "nvarchar_max":
         return plp(None if v is None else us(str(v)))
     return struct.pack("<H", 0xFFFF) if v is None else struct.pack("<H", len(us(str(v)))) + us(str(v))
@@ -319,68 +300,21 @@ def read_type_value(buf, pos):
     """Reads a parameter's TYPE_INFO and value; returns (python value, new position)."""
     t = buf[pos]
     pos += 1
-    if t in (0x26, 0x68, 0x6D, 0x6F, 0x6E, 0x6A, 0x6C):  # INTN BITN FLTN DATETIMN MONEYN DECIMALN NUMERICN
-        maxlen = buf[pos]
-        pos += 1
-        if t in (0x6A, 0x6C):
-            prec, scale = buf[pos], buf[pos + 1]
-            pos += 2
-        n = buf[pos]
-        pos += 1
-        raw = buf[pos:pos + n]
-        pos += n
+    if t in (0x26, 0x68, 0x6F):  # INTN BITN DATETIMN
+        n = buf[pos + 1]
+        raw = buf[pos + 2:pos + 2 + n]
+        pos += 2 + n
         if n == 0:
             return None, pos
         if t == 0x26:
             return int.from_bytes(raw, "little", signed=True), pos
         if t == 0x68:
             return int(raw[0] != 0), pos
-        if t == 0x6D:
-            return struct.unpack("<d" if n == 8 else "<f", raw)[0], pos
-        if t == 0x6F:
-            if n == 8:
-                days, ticks = struct.unpack("<iI", raw)
-                d = datetime(1900, 1, 1) + timedelta(days=days, milliseconds=round(ticks * 1000 / 300))
-            else:
-                days, mins = struct.unpack("<HH", raw)
-                d = datetime(1900, 1, 1) + timedelta(days=days, minutes=mins)
-            return fmt_dt(d), pos
-        if t in (0x6A, 0x6C):
-            sign = raw[0]
-            num = int.from_bytes(raw[1:], "little")
-            val = num / (10 ** scale)
-            return (val if sign else -val), pos
-        if t == 0x6E:
-            if n == 8:
-                hi, lo = struct.unpack("<iI", raw)
-                return ((hi << 32) | lo) / 10000.0, pos
-            return struct.unpack("<i", raw)[0] / 10000.0, pos
-    if t == 0x28:  # DATEN
-        n = buf[pos]
-        pos += 1
-        if n == 0:
-            return None, pos
-        d = date(1, 1, 1) + timedelta(days=int.from_bytes(buf[pos:pos + 3], "little"))
-        return d.strftime("%Y-%m-%d"), pos + 3
-    if t in (0x29, 0x2A):  # TIMEN DATETIME2N
-        scale = buf[pos]
-        n = buf[pos + 1]
-        pos += 2
-        if n == 0:
-            return None, pos
-        raw = buf[pos:pos + n]
-        tlen = n - 3 if t == 0x2A else n
-        ticks = int.from_bytes(raw[:tlen], "little")
-        secs = ticks / (10 ** scale)
-        if t == 0x29:
-            return str(timedelta(seconds=secs)), pos + n
-        d = datetime(1, 1, 1) + timedelta(days=int.from_bytes(raw[tlen:], "little"), seconds=secs)
-        return fmt_dt(d), pos + n
-    if t in (0xE7, 0xEF, 0xA7, 0xAF, 0xA5, 0xAD):  # NVARCHAR NCHAR VARCHAR CHAR VARBINARY BINARY
+        days, ticks = struct.unpack("<iI", raw)
+        return fmt_dt(datetime(1900, 1, 1) + timedelta(days=days, milliseconds=round(ticks * 1000 / 300))), pos
+    if t == 0xE7:  # NVARCHAR, nvarchar(max) as PLP chunks
         maxlen = struct.unpack_from("<H", buf, pos)[0]
-        pos += 2
-        if t not in (0xA5, 0xAD):
-            pos += 5
+        pos += 2 + 5
         if maxlen == 0xFFFF:
             total = struct.unpack_from("<Q", buf, pos)[0]
             pos += 8
@@ -401,17 +335,14 @@ def read_type_value(buf, pos):
                 return None, pos
             raw = buf[pos:pos + n]
             pos += n
-        if t in (0xA5, 0xAD):
-            return bytes(raw), pos
-        return (bytes(raw).decode("utf-16-le") if t in (0xE7, 0xEF) else bytes(raw).decode("cp1252")), pos
-    if t in (0x63, 0x23):  # NTEXT TEXT
+        return bytes(raw).decode("utf-16-le"), pos
+    if t == 0x63:  # NTEXT: SqlClient sends a statement longer than 4000 characters this way
         pos += 4 + 5
         n = struct.unpack_from("<i", buf, pos)[0]
         pos += 4
         if n < 0:
             return None, pos
-        raw = bytes(buf[pos:pos + n])
-        return (raw.decode("utf-16-le") if t == 0x63 else raw.decode("cp1252")), pos + n
+        return bytes(buf[pos:pos + n]).decode("utf-16-le"), pos + n
     raise SqlError("The stand-in does not read parameters of TDS type 0x%02X." % t)
 
 
@@ -525,7 +456,6 @@ class Session(socketserver.BaseRequestHandler):
         self.send(bytes(head) + b"\xFF" + bytes(body), 0x04)
 
     def login(self, data):
-        global PACKET
         user, pw, db, size = parse_login(data)
         db = db or "master"
         login = next((l for l in CONFIG["logins"] if l["login"].lower() == user.lower()), None)
