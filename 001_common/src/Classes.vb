@@ -39,7 +39,7 @@ End Class
 Public Class ListviewPrints
 End Class
 ''' <summary>
-''' Группа активности аккаунта и её продуктивность; GroupID совпадает с Activity.GroupID.
+''' An account's activity group and its productivity; GroupID matches Activity.GroupID.
 ''' </summary>
 <DataContract(Namespace:="Z")>
 Public Class _Group
@@ -47,7 +47,7 @@ Public Class _Group
     <DataMember> Public Property Productivity As _Productivity
 End Class
 ''' <summary>
-''' Итоги дня пользователя для строки Stats2. Время в секундах.
+''' A user's day totals for a Stats2 row. Times in seconds.
 ''' </summary>
 Public Class DayResultsClass
     Public Property DayStart As Date

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports HtmlAgilityPack
 
 ''' <summary>
-''' Общие методы библиотеки. Вызываются как CommonMethods.X и без имени модуля.
+''' Common methods of the library. Called as CommonMethods.X and without the module name.
 ''' </summary>
 Public Module CommonMethods
 
@@ -11,14 +11,14 @@ Public Module CommonMethods
         AutoMode
     End Enum
 
-#Region "Время"
+#Region "Time"
     Public Function TimeFromSeconds2(ByVal Seconds As Long) As TimeSpan
         Return TimeSpan.FromSeconds(Seconds)
     End Function
 
     ''' <summary>
-    ''' Секунды в виде ч:мм:сс; часы не сворачиваются в сутки, так 90000 даёт "25:00:00". Без
-    ''' ShowZeroHours время меньше часа выводится как мм:сс.
+    ''' Seconds as h:mm:ss; hours do not roll over into days, so 90000 gives "25:00:00". Without
+    ''' ShowZeroHours a time under an hour is shown as mm:ss.
     ''' </summary>
     Public Function SecondsToHHMMSS2(ByVal Seconds As Long, ByVal ShowZeroHours As Boolean) As String
         Dim t As TimeSpan = TimeSpan.FromSeconds(Seconds)
@@ -28,7 +28,7 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Минуты в виде "9 ч 15 мин", меньше часа - "15 мин".
+    ''' Minutes as "9 ч 15 мин", under an hour "15 мин".
     ''' </summary>
     Public Function FormatMinutesHours(ByVal Minutes As Decimal) As String
         Dim TotalMinutes As Long = Math.Round(Minutes)
@@ -37,8 +37,8 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Когда это было относительно текущего времени: "только что", "5 мин. назад", "3 ч. назад",
-    ''' "вчера в 14:30", иначе дата и время.
+    ''' How long ago it was from now: "только что", "5 мин. назад", "3 ч. назад",
+    ''' "вчера в 14:30", else the date and time.
     ''' </summary>
     Public Function TimeAgo(ByVal DateValue As Date) As String
         Dim Span As TimeSpan = Now.Subtract(DateValue)
@@ -51,7 +51,7 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Время последней активности; не заданная дата даёт "-".
+    ''' Time of the last activity; a date not set gives "-".
     ''' </summary>
     Public Function LastDateTimeToText(ByVal DateValue As Date) As String
         If DateValue.GetHashCode = 0 Then Return "-"
@@ -59,7 +59,7 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' True, если дата не входит в список выходных дней.
+    ''' True when the date is not in the list of days off.
     ''' </summary>
     Public Function CheckDayOff(ByVal DaysOff As List(Of _DaysOff), ByVal DateValue As Date) As Boolean
         If DaysOff Is Nothing Then Return True
@@ -67,8 +67,8 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Минуты опоздания сверх AllowedDelay относительно начала "ЧЧ:мм - ЧЧ:мм"; 0, если опоздания
-    ''' нет или время работы не задано.
+    ''' Minutes late beyond AllowedDelay from the start of "HH:mm - HH:mm"; 0 when not late or the
+    ''' working time is not set.
     ''' </summary>
     Public Function CheckWorkingTimeLate(ByVal WorkingTime As String, ByVal Arrival As Date, ByVal AllowedDelay As Integer) As Integer
         If WorkingTime Is Nothing OrElse Not WorkingTime.Contains("-") Then Return 0
@@ -80,7 +80,7 @@ Public Module CommonMethods
     End Function
 #End Region
 
-#Region "Текст"
+#Region "Text"
     Public Function StripHTML(ByVal Html As String) As String
         If Html Is Nothing OrElse Html = "" Then Return ""
         Dim doc As New HtmlDocument
@@ -89,7 +89,7 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Слова текста: последовательности букв и цифр.
+    ''' Words of the text: runs of letters and digits.
     ''' </summary>
     Public Function GetTextWords(ByVal Text As String) As List(Of String)
         Dim Words As New List(Of String)
@@ -101,8 +101,8 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' "~значение" ищется как подстрока текста; значение из нескольких слов совпадает, когда все его
-    ''' слова есть в списке слов текста; одно слово ищется в тексте как целое слово.
+    ''' "~value" is searched as a substring of the text; a value of several words matches when all its
+    ''' words are in the text's word list; a single word is searched in the text as a whole word.
     ''' </summary>
     Public Function TextSearchNew(ByVal Text As String, ByVal SearchValue As String, ByVal SearchMode As TextSearchNew_SearchMode, ByVal TextWords As List(Of String)) As Boolean
         If Text Is Nothing OrElse SearchValue Is Nothing Then Return False
@@ -120,13 +120,13 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Текст нажатых клавиш без служебных клавиш в квадратных скобках ("[Enter]") и управляющих
-    ''' символов.
+    ''' Typed text without the special keys in square brackets ("[Enter]") and control
+    ''' characters.
     ''' </summary>
     Public Function ProcessTexts(ByVal Text As String, ByVal Log As MainLog) As String
         Try
             If Text Is Nothing Then Return ""
-            Return Regex.Replace(Regex.Replace(Text, "\[[^\[\]]*\]", ""), "\p{C}", "")
+            Return Regex.Replace(Regex.Replace(Text, "\[[^\[\]]*\]", ""), "\p{Cc}", "")
         Catch ex As Exception
             If Log IsNot Nothing Then Log.Write(ex)
             Return ""
@@ -134,7 +134,7 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Название комплектующего из ключевого слова оповещения.
+    ''' Name of the hardware part from the alert's keyword.
     ''' </summary>
     Public Function ProcessHardwareName(ByVal Keyword As String) As String
         If Keyword Is Nothing OrElse Trim(Keyword) = "" Then Return "Комплектующие"
@@ -152,7 +152,7 @@ Public Module CommonMethods
     End Function
 #End Region
 
-#Region "Пути и адреса"
+#Region "Paths and addresses"
     Public Function GetDomainOnlyFromURL(ByVal URL As String) As String
         If URL Is Nothing OrElse Trim(URL) = "" Then Return ""
         Dim u As String = Trim(URL)
@@ -165,7 +165,7 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Папка данных запущенной программы.
+    ''' Data folder of the running program.
     ''' </summary>
     Public Function GetAppDataPath() As String
         Return Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\" & Application.ProductName
@@ -181,10 +181,10 @@ Public Module CommonMethods
     End Function
 #End Region
 
-#Region "Настройки"
+#Region "Settings"
     ''' <summary>
-    ''' Читает настройки сервера, записанные DataContractSerializer; Nothing, если файл не
-    ''' прочитан.
+    ''' Reads server settings written by DataContractSerializer; Nothing when the file is not
+    ''' read.
     ''' </summary>
     Public Function LoadServerSettings(ByVal FileName As String) As _ServerSettings
         Try
@@ -198,10 +198,10 @@ Public Module CommonMethods
     End Function
 #End Region
 
-#Region "Сеть"
+#Region "Network"
     ''' <summary>
-    ''' Тело ответа на GET-запрос в виде текста. При ошибке возвращает "", а с ThrowOnError
-    ''' передаёт исключение вызывающему.
+    ''' Body of the reply to a GET request as text. On error returns "", and with ThrowOnError
+    ''' passes the exception to the caller.
     ''' </summary>
     Public Function DownloadAsync(ByVal URL As String, ByVal ThrowOnError As Boolean) As String
         Try
@@ -216,10 +216,10 @@ Public Module CommonMethods
     End Function
 #End Region
 
-#Region "Статистика"
+#Region "Statistics"
     ''' <summary>
-    ''' Группы аккаунта из столбца AccountSettings.Groups: список _Group, записанный
-    ''' DataContractSerializer. Пустое значение даёт пустой список.
+    ''' The account's groups from the AccountSettings.Groups column: a list of _Group written by
+    ''' DataContractSerializer. An empty value gives an empty list.
     ''' </summary>
     Public Function ParseGroups(ByVal GroupsXml As String) As List(Of _Group)
         If GroupsXml Is Nothing OrElse Trim(GroupsXml) = "" Then Return New List(Of _Group)
@@ -230,8 +230,8 @@ Public Module CommonMethods
     End Function
 
     ''' <summary>
-    ''' Распределяет активное время каждой записи по продуктивности её группы. С
-    ''' UnknownAsNeutral записи без известной группы считаются нейтральными.
+    ''' Spreads each record's active time by its group's productivity. With
+    ''' UnknownAsNeutral, records with no known group count as neutral.
     ''' </summary>
     Public Sub PrepareProductivity2(ByVal List As List(Of ProductivityClass.ProductivityItem), ByVal UnknownAsNeutral As Boolean, ByVal Groups As List(Of _Group))
         For Each item In List
@@ -253,7 +253,7 @@ Public Module CommonMethods
 End Module
 
 ''' <summary>
-''' Журнал: создаёт файл и дописывает в него строки с датой, из любого потока.
+''' Log: creates the file and appends dated lines to it, from any thread.
 ''' </summary>
 Public Class MainLog
     Private ReadOnly _Path As String
@@ -276,7 +276,7 @@ Public Class MainLog
 End Class
 
 ''' <summary>
-''' StringWriter, у которого Encoding - UTF-8, чтобы XML объявлял utf-8.
+''' A StringWriter whose Encoding is UTF-8, so that XML declares utf-8.
 ''' </summary>
 Public Class Utf8StringWriter
     Inherits IO.StringWriter

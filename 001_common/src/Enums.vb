@@ -93,17 +93,11 @@ End Enum
 ''' Stored as an integer in Chats.ChatType2. Only the outgoing mail types count as sent emails.
 ''' </summary>
 <DataContract(Namespace:="Z")> Public Enum _Social2ResultType
-    <EnumMember> Unknown = 0
-    <EnumMember> GoogleMailOut = 1
-    <EnumMember> GoogleMailIn = 2
-    <EnumMember> MailRuOut = 3
-    <EnumMember> MailRuIn = 4
-    <EnumMember> YandexMailOut = 5
-    <EnumMember> YandexMailIn = 6
-    <EnumMember> RoundCubeOut = 7
-    <EnumMember> RoundCubeIn = 8
-    <EnumMember> SMTP = 9
-    <EnumMember> POP3 = 10
+    <EnumMember> GoogleMailOut = 0
+    <EnumMember> MailRuOut = 1
+    <EnumMember> YandexMailOut = 2
+    <EnumMember> RoundCubeOut = 3
+    <EnumMember> SMTP = 4
 End Enum
 
 <DataContract(Namespace:="Z")> Public Enum _Rule2ConditionObjectType

@@ -89,11 +89,14 @@ Public Class RecalcStatsTests
         Dim B = NewUser(Account, -300)
         Dim YA = Yesterday(180)
         Dim YB = Yesterday(-300)
-        Exec("INSERT INTO Keystrokes (UserID, DateTime, TextValue) VALUES (@p0, @p1, @p2)", A, YA.AddHours(10).AddMinutes(-180), "привет[Enter]мир")
+        Exec("INSERT INTO Keystrokes (UserID, DateTime, TextValue) VALUES (@p0, @p1, @p2)", A, YA.AddHours(10).AddMinutes(-180), "привет[Enter]мир😀")
         Exec("INSERT INTO Keystrokes (UserID, DateTime, TextValue) VALUES (@p0, @p1, @p2)", A, YA.AddDays(-1).AddHours(10).AddMinutes(-180), "вчерашнее")
-        For Each ChatType In {_Social2ResultType.GoogleMailOut, _Social2ResultType.SMTP, _Social2ResultType.GoogleMailIn}
-            Exec("INSERT INTO Chats (UserID, DateTime, ChatType2) VALUES (@p0, @p1, @p2)", A, YA.AddHours(11).AddMinutes(-180), CInt(ChatType))
+        ' 99: a chat type that is no outgoing mail.
+        For Each ChatType In {CInt(_Social2ResultType.GoogleMailOut), CInt(_Social2ResultType.SMTP), 99}
+            Exec("INSERT INTO Chats (UserID, DateTime, ChatType2) VALUES (@p0, @p1, @p2)", A, YA.AddHours(11).AddMinutes(-180), ChatType)
         Next
+        ' Typed text that looks like a date is still text.
+        Exec("INSERT INTO Keystrokes (UserID, DateTime, TextValue) VALUES (@p0, @p1, @p2)", B, YB.AddHours(10).AddMinutes(300), "2026-12-01")
         Events("Prints", A, 180, YA.AddHours(11), 2)
         Events("Files", A, 180, YA.AddHours(12), 3)
         Events("Risks", A, 180, YA.AddHours(13), 1)
@@ -120,7 +123,8 @@ Public Class RecalcStatsTests
         Assert.Equal(YA, RA("Date1"))
         Assert.Equal(YA.AddHours(9), RA("DayStart"))
         Assert.Equal(YA.AddHours(12).AddMinutes(30), RA("DayEnd"))
-        Assert.Equal(9, RA("NumKeys"))
+        ' The emoji is one surrogate pair: two characters.
+        Assert.Equal(11, RA("NumKeys"))
         Assert.Equal(2, RA("NumEmails"))
         Assert.Equal(2, RA("NumPrints"))
         Assert.Equal(1, RA("NumRisks"))
@@ -138,7 +142,7 @@ Public Class RecalcStatsTests
         Assert.Equal(0, RB("ProductiveTime"))
         Assert.Equal(1200 - 601, RB("UnproductiveTime"))
         Assert.Equal(30, RB("InactiveTime"))
-        Assert.Equal(0, RB("NumKeys"))
+        Assert.Equal(10, RB("NumKeys"))
         Assert.Contains("RecalcStats completed, 2 records written", File.ReadAllText(LogFile))
     End Sub
 

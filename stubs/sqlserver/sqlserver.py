@@ -7,8 +7,9 @@ that encryption is not supported; LOGIN7 is checked against the logins and datab
 sqlserver.json beside this file. SQL batches and RPC calls of sp_executesql run after the T-SQL
 that the project uses is translated for SQLite: GETDATE(), GETUTCDATE(), DATEADD, CAST(x AS Date),
 TOP n, IDENTITY columns, NVARCHAR(MAX), dbo. names. Dates are kept as text 'YYYY-MM-DD' and
-datetimes as 'YYYY-MM-DD HH:MM:SS.fff'; results are typed from their values (int, bigint,
-datetime, date, nvarchar). Parameters may be int, bit, datetime, nvarchar or NULL. Errors go back
+datetimes as 'YYYY-MM-DD HH:MM:SS.fff'. A column read from a text column of a table goes back as
+nvarchar, as declared; other results are typed from their values (int, bigint, datetime, date,
+nvarchar). Parameters may be int, bit, datetime, nvarchar or NULL. Errors go back
 as ERROR tokens.
 """
 import json, os, re, socketserver, sqlite3, struct, sys, threading
@@ -23,6 +24,15 @@ COLLATION = bytes([0x09, 0x04, 0xD0, 0x00, 0x34])
 DT_RE = re.compile(r"^\d{4}-\d{2}-\d{2} \d{2}:\d{2}:\d{2}(\.\d{1,3})?$")
 D_RE = re.compile(r"^\d{4}-\d{2}-\d{2}$")
 LOCKS = {}
+
+
+class Text(str):
+    """A value read from a column declared as text: it goes back as nvarchar, whatever it looks like."""
+
+
+for _name in ("NVARCHAR", "VARCHAR", "NCHAR", "CHAR", "NTEXT", "TEXT"):
+    sqlite3.register_converter(_name, lambda raw: Text(raw.decode("utf-8")))
+sqlite3.register_converter("DATE", lambda raw: raw.decode("utf-8"))  # dates stay text, not Python's own date
 
 
 class SqlError(Exception):
@@ -73,7 +83,8 @@ def f_datetime(value):
 
 def connect(dbname):
     os.makedirs(DATA, exist_ok=True)
-    con = sqlite3.connect(os.path.join(DATA, dbname + ".sqlite"), isolation_level=None, check_same_thread=False, timeout=30)
+    con = sqlite3.connect(os.path.join(DATA, dbname + ".sqlite"), isolation_level=None, check_same_thread=False, timeout=30,
+                          detect_types=sqlite3.PARSE_DECLTYPES)
     con.create_function("tds_getdate", 0, lambda: fmt_dt(datetime.now()))
     con.create_function("tds_getutcdate", 0, lambda: fmt_dt(datetime.now(timezone.utc).replace(tzinfo=None)))
     con.create_function("tds_dateadd", 3, f_dateadd)
@@ -230,11 +241,12 @@ def envchange(kind, new, old=""):
 
 def typed_column(values):
     vals = [v for v in values if v is not None]
+    declared_text = any(isinstance(v, Text) for v in vals)
     if vals and all(isinstance(v, int) for v in vals):
         return "bigint" if any(v > 2147483647 or v < -2147483648 for v in vals) else "int"
-    if vals and all(isinstance(v, str) and DT_RE.match(v) for v in vals):
+    if vals and not declared_text and all(isinstance(v, str) and DT_RE.match(v) for v in vals):
         return "datetime"
-    if vals and all(isinstance(v, str) and D_RE.match(v) for v in vals):
+    if vals and not declared_text and all(isinstance(v, str) and D_RE.match(v) for v in vals):
         return "date"
     if not vals:
         return "int"
