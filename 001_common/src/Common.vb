@@ -155,12 +155,12 @@ Public Class _UsersListClass
     Private UsersList As New List(Of _UsersList2)
 
     Public Function GetUserIDByUserName(ByVal UserName As String) As Integer
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return -1
-        ' With exactly one user, that user's ID is returned without comparing the name.
-        If UsersList.Count = 1 Then Return UsersList(0).UserID
-
         Try
             cacheLock.EnterReadLock()
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return -1
+            ' With exactly one user, that user's ID is returned without comparing the name.
+            If UsersList.Count = 1 Then Return UsersList(0).UserID
+
             ' Names compare case-insensitively. If names are duplicated, Find returns the first
             ' one added.
             Dim FoundUser = UsersList.Find(Function(m As _UsersList2) m.UserName.ToLower = UserName.ToLower)
@@ -173,11 +173,11 @@ Public Class _UsersListClass
     End Function
 
     Public Function GetUserIDBySID(ByVal SID As String) As Integer
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return -1
-        If UsersList.Count = 1 Then Return UsersList(0).UserID
-
         Try
             cacheLock.EnterReadLock()
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return -1
+            If UsersList.Count = 1 Then Return UsersList(0).UserID
+
             ' SIDs compare exactly, including case.
             Dim FoundUser = UsersList.Find(Function(m As _UsersList2) m.SID = SID)
             If FoundUser IsNot Nothing Then Return FoundUser.UserID
@@ -190,12 +190,12 @@ Public Class _UsersListClass
     Public Function GetRuleByUserID(ByVal UserID As Integer) As List(Of common._Rule2)
         ' -1 is what the ID lookups return when nothing is found, so it short-circuits to Nothing.
         If UserID = -1 Then Return Nothing
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return Nothing
-        ' With exactly one user, that user's rules are returned whatever UserID was asked for.
-        If UsersList.Count = 1 Then Return UsersList(0).Rules2
-
         Try
             cacheLock.EnterReadLock()
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return Nothing
+            ' With exactly one user, that user's rules are returned whatever UserID was asked for.
+            If UsersList.Count = 1 Then Return UsersList(0).Rules2
+
             Dim FoundUser = UsersList.Find(Function(m As _UsersList2) m.UserID = UserID)
             If FoundUser IsNot Nothing Then Return FoundUser.Rules2
         Finally
@@ -206,11 +206,11 @@ Public Class _UsersListClass
     End Function
     Public Function GetUserSettingsByUserID(ByVal UserID As Integer) As common._UsersCloudServiceSettings
         If UserID = -1 Then Return Nothing
-        If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return Nothing
-        If UsersList.Count = 1 Then Return UsersList(0).UserSettings
-
         Try
             cacheLock.EnterReadLock()
+            If UsersList Is Nothing OrElse UsersList.Count = 0 Then Return Nothing
+            If UsersList.Count = 1 Then Return UsersList(0).UserSettings
+
             Dim FoundUser = UsersList.Find(Function(m As _UsersList2) m.UserID = UserID)
             If FoundUser IsNot Nothing Then Return FoundUser.UserSettings
         Finally

@@ -57,7 +57,7 @@ Imports System.Runtime.Serialization
                 Dim _SpanTime As TimeSpan = LastActivity.Subtract(DayStartTime)
 
                 ' Hours drops whole days. Start 08:30 and last activity 17:45 give "9 ч 15 мин".
-                If _SpanTime.TotalMinutes > 60 Then
+                If _SpanTime.TotalMinutes >= 60 Then
                     Return _SpanTime.Hours & " ч " & _SpanTime.Minutes & " мин"
                 Else
                     Return _SpanTime.Minutes & " мин"

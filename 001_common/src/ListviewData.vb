@@ -132,7 +132,8 @@ Public Class ListviewProductivity
     Public ReadOnly Property ActivityPercent As String
         Get
             ' "/" divides as Double and Int drops the fraction, so 5400 active of 28800 total
-            ' (18.75) shows "18%".
+            ' (18.75) shows "18%". A row with no total time shows "0%".
+            If TotalTime = 0 Then Return "0%"
             Return Int((ActiveTime * 100) / TotalTime) & "%"
         End Get
     End Property

@@ -48,10 +48,10 @@ Public Module RaspCalcModule
 
                     For Each day As RaspClass.DayItem In user.List
 
-                        ' This compares the exact Date, time included, unlike the calendar-date
-                        ' match used when filling; days added above sit at midnight. When several
-                        ' comments hit the same user and date, the last one in Rasp.Comments wins.
-                        If day.DateValue = Comment.DateValue Then
+                        ' This compares calendar dates, like the match used when filling, so a
+                        ' time of day on either side does not matter. When several comments hit
+                        ' the same user and date, the last one in Rasp.Comments wins.
+                        If day.DateValue.Date = Comment.DateValue.Date Then
 
                             day.Comment = Comment.Comment
 
@@ -91,6 +91,10 @@ Public Module RaspCalcModule
                         AddDayItemTypeList(day.TypeList, RaspClass.DayItem.DayType.Holiday)
 
                     Else
+
+                        If user.Settings Is Nothing Then
+                            user.Settings = New _AliasProfileSettings
+                        End If
 
                         ' Day1 to Day7 map Monday to Sunday here, not to the DayOfWeek numbers
                         ' where Sunday is 0.

@@ -46,11 +46,8 @@ End Class
     <DataMember> Public Property Manufacturer As String
     <DataMember> Public Property NumberOfCores As String
 End Class
-''' <summary>
-''' None of its properties carry DataMember, so DataContractSerializer writes none of them.
-''' </summary>
 <DataContract(Namespace:="Z")> Public Class TypeComponents
-    Public Property HWInfo As _HWInfo = New _HWInfo
-    Public Property ComputerName As String
-    Public Property DateTime As DateTime
+    <DataMember> Public Property HWInfo As _HWInfo = New _HWInfo
+    <DataMember> Public Property ComputerName As String
+    <DataMember> Public Property DateTime As DateTime
 End Class

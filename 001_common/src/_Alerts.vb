@@ -92,10 +92,15 @@ Public Class ListViewAlerts
                 Case _AlertType.EarlyCare : Return "Ушел раньше на " & CommonMethods.FormatMinutesHours(AlertPercentAlias)
                 Case _AlertType.Progul : Return "Прогул рабочего дня"
                 Case _AlertType.NewLocation
-                    ' Here AlertObject is read as a JSON object with ip, region and city. A parse
-                    ' error returns Nothing.
+                    ' AlertObject is read in the "ip,region,city|ip,region,city" form that Description
+                    ' reads, showing the new location, or else as a JSON object with ip, region and
+                    ' city. A missing part or a parse error returns Nothing.
                     If AlertObject <> "" Then
                         Try
+                            If AlertObject.Contains("|") Then
+                                Dim locNewSplit = AlertObject.Split("|")(1)
+                                Return "Новое местоположение: " & locNewSplit.Split(",")(1) & ", " & locNewSplit.Split(",")(2) & " (" & locNewSplit.Split(",")(0) & ")"
+                            End If
                             Dim iPObj = Newtonsoft.Json.Linq.JObject.Parse(AlertObject)
                             If iPObj IsNot Nothing Then
                                 Dim ipLoc = iPObj.ToObject(Of _IPJson)

@@ -60,8 +60,10 @@ Public Class RaspCalcTests
         Settings.DaysOff.Add(New _DaysOff With {.DateValue = Monday})
         Dim Rasp = NewRasp(Settings)
         Rasp.Comments.Add(New RaspClass.RaspComment With {.AliasID = 7, .DateValue = Monday.AddDays(1), .IsVacation = True, .Comment = "отпуск"})
+        ' A user with no settings has no scheduled days.
+        Rasp.Users.Add(New RaspClass.UsersItem With {.AliasID = 8})
         RaspCalc(Rasp, Monday, Monday.AddDays(1))
-        For Each Item In Rasp.Users(0).List
+        For Each Item In Rasp.Users(0).List.Concat(Rasp.Users(1).List)
             Assert.Equal(RaspClass.DayItem.DayType.Holiday, Item.TypeList.Single.Type)
         Next
         Assert.Equal("отпуск", Rasp.Users(0).List.Find(Function(m) m.DateValue = Monday.AddDays(1)).Comment)
@@ -69,7 +71,7 @@ Public Class RaspCalcTests
 
     <Fact>
     Public Sub CommentFixes_ReplaceTheWeeklySchedule()
-        Dim Day As New RaspClass.DayItem With {.DateValue = Monday, .TimeFrom = Monday.AddHours(10).AddMinutes(30), .TimeTo = Monday.AddHours(16).AddMinutes(30)}
+        Dim Day As New RaspClass.DayItem With {.DateValue = Monday.AddHours(10).AddMinutes(30), .TimeFrom = Monday.AddHours(10).AddMinutes(30), .TimeTo = Monday.AddHours(16).AddMinutes(30)}
         Dim Rasp = NewRasp(Workdays(), Day)
         Rasp.Comments.Add(New RaspClass.RaspComment With {.AliasID = 7, .DateValue = Monday, .Hours = "5", .DayStart = "10:00"})
         RaspCalc(Rasp, Monday, Monday)

@@ -49,8 +49,10 @@ Public Class TextsTests
     Public Sub Alerts_NewLocationTexts()
         Dim Alert As New ListViewAlerts With {.AlertType = _AlertType.NewLocation, .AlertObject = "1.1.1.1,Москва,Москва|2.2.2.2,Тверская обл.,Тверь"}
         Assert.Equal("<html>Старое местоположение: <b>Москва, Москва</b> (1.1.1.1)<br>Новое местоположение:  <b>Тверская обл., Тверь</b> (2.2.2.2)", Alert.Description)
+        Assert.Equal("Новое местоположение: Тверская обл., Тверь (2.2.2.2)", Alert.DescriptionNOHTML)
         Alert.AlertObject = "1.1.1.1"
         Assert.Null(Alert.Description)
+        Assert.Null(Alert.DescriptionNOHTML)
         Alert.AlertObject = "{""ip"":""2.2.2.2"",""region"":""Тверская обл."",""city"":""Тверь""}"
         Assert.Equal("Новое местоположение: Тверская обл., Тверь (2.2.2.2)", Alert.DescriptionNOHTML)
     End Sub
@@ -121,6 +123,11 @@ Public Class TextsTests
         Assert.Equal(_PriceUserOrGroupPriceType.ForUserOrGroup, Price.UserOrGroupPriceType)
         Dim Node As _AdditionalUserRolesUsersGroups = RoundTrip(New _AdditionalUserRolesUsersGroups With {.ItemType = _TypeNodeID.Group, .ID = 4})
         Assert.Equal(_TypeNodeID.Group, Node.ItemType)
+        Dim Components As New TypeComponents With {.ComputerName = "PC-1"}
+        Components.HWInfo.CPU.Add(New CPUInfo With {.Name = "Intel"})
+        Dim ComponentsBack As TypeComponents = RoundTrip(Components)
+        Assert.Equal("PC-1", ComponentsBack.ComputerName)
+        Assert.Equal("Intel", ComponentsBack.HWInfo.CPU(0).Name)
     End Sub
 
     Private Shared Function RoundTrip(Of T)(ByVal Value As T) As T
