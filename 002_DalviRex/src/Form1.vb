@@ -202,6 +202,7 @@ Public Class Form1
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
+            Return
         End Try
 
         MsgBox("Настройки сохранены", MsgBoxStyle.Information)

@@ -65,6 +65,14 @@ Public Class ServiceTests
         Assert.False(File.Exists(SettingsFile()))
     End Sub
 
+    <Fact>
+    Public Sub Save_WhenTheServerFileCannotBeWritten_ShowsOnlyTheError()
+        Directory.CreateDirectory(FormRunner.DataPath & "/Server")
+        Save("user@example.org", "secret", Monitor)
+        Assert.Single(Runner.Messages)
+        Assert.NotEqual("Настройки сохранены", Runner.Messages(0))
+    End Sub
+
     Private Function Click(ByVal Act As Action(Of Form1)) As List(Of String)
         Runner.Run(Act)
         Return Runner.Messages
