@@ -143,7 +143,7 @@ Public Module CommonMethods
 
     Public Function IsFileUploadOutsideDomain(ByVal RecordType As _RecordType, ByVal ObjectType As Integer) As Boolean
         If RecordType <> _RecordType.TypeFiles Then Return False
-        Select Case CType(ObjectType, _NewRuleObjectType)
+        Select Case ObjectType
             Case _NewRuleObjectType.FilesUploadFileNameContains, _NewRuleObjectType.FilesUploadFileNameNOTContains,
                  _NewRuleObjectType.FilesUploadURLContains, _NewRuleObjectType.FilesUploadURLNOTContains
                 Return True

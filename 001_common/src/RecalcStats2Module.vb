@@ -289,10 +289,9 @@ Public Module RecalcStats2Module
                             ' and s of 601, so an ActiveTime of 3600 becomes 2999.
                             If Item1.ClassToSave.DayEnd.GetHashCode <> 0 AndAlso Item1.ClassToSave.DayEnd.Date > t1 Then
                                 Dim t2 As Date = New Date(t1.Year, t1.Month, t1.Day, 23, 59, 59)
-                                Dim s As Integer = 0
                                 ' TotalSeconds is a Double, and assigning it to an Integer rounds
                                 ' it to the nearest whole second.
-                                s = Item1.ClassToSave.DayEnd.Subtract(t2).TotalSeconds
+                                Dim s As Integer = Item1.ClassToSave.DayEnd.Subtract(t2).TotalSeconds
                                 If Item1.UserID = 1053 Then Log.Write(Item1.ClassToSave.DayEnd & " " & t1 & " " & s)
                                 If Item1.ClassToSave.ActiveTime > 0 Then Item1.ClassToSave.ActiveTime = Item1.ClassToSave.ActiveTime - s
                                 If Item1.ClassToSave.NeutralTime > 0 Then Item1.ClassToSave.NeutralTime = Item1.ClassToSave.NeutralTime - s

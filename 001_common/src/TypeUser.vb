@@ -52,8 +52,7 @@ Public Class _AdditionalUser
         Get
             ' FIO wins only when it is neither Nothing nor empty. A whitespace-only FIO is still
             ' returned. If FIO is unusable and UserName is Nothing, Name is Nothing.
-            Dim lName As String = If(FIO Is Nothing OrElse FIO = "", UserName, FIO)
-            Return lName
+            Return If(FIO Is Nothing OrElse FIO = "", UserName, FIO)
         End Get
     End Property
     ''' <summary>

@@ -83,10 +83,8 @@ Public Class ListviewChrono
     ''' </summary>
     Public ReadOnly Property DetailedChronoNoHTML As String
         Get
-            Dim retString As String
-            ' retString starts as Nothing, and & treats Nothing as an empty string, so the result
-            ' begins with the space.
-            retString = retString & " <b>" & Activity.Replace("<", "&lt;").Replace(">", "&gt;") & "</b><br><br>"
+            ' The result begins with the space.
+            Dim retString As String = " <b>" & Activity.Replace("<", "&lt;").Replace(">", "&gt;") & "</b><br><br>"
             For Each X In DetailedChrono
                 Dim sTitle As String = ""
                 If IsWebsite Then

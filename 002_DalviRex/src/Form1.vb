@@ -93,7 +93,7 @@ Public Class Form1
     Private Sub ApplyServerSettings()
         If Me.InvokeRequired Then
             ' Off the UI thread this queues the call and returns before any setting is written.
-            Dim d As New ShowServerSettings_Delegate(AddressOf ApplyServerSettings)
+            Dim d As New ApplyServerSettings_Delegate(AddressOf ApplyServerSettings)
             Me.BeginInvoke(d)
         Else
             If RServerSettings Is Nothing Then
@@ -264,7 +264,7 @@ Public Class Form1
             Return "http://" & RServerSettings.HostAddress & "/v3/api/"
         End If
     End Function
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles RadButton1.Click
+    Private Sub RadButton1_Click(sender As Object, e As EventArgs) Handles RadButton1.Click
         DoAbbyyTest(Application.StartupPath & "\ocr-test.png", txtAbbyyAppID.Text, txtAbbyyPassword.Text)
     End Sub
 
@@ -411,7 +411,7 @@ Public Class Form1
                 Dim w = JsonConvert.DeserializeObject(Of _YandexJson)(sOut)
                 ' The test passes only when result is non-empty.
                 If w IsNot Nothing AndAlso w.result <> "" Then
-                    MsgBox("Тест: ОК" & vbCrLf & vbCrLf & "Баланс: " & CStr(UnitsBilling), MsgBoxStyle.Information)
+                    MsgBox("Тест: ОК" & vbCrLf & vbCrLf & "Баланс: " & UnitsBilling, MsgBoxStyle.Information)
                     Return Nothing
                 Else
                     MsgBox("Ошибка: неизвестный ответ сервера", MsgBoxStyle.Exclamation)

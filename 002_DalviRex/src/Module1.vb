@@ -73,13 +73,13 @@ Module Module1
                 ' Only the presence of the older settings is tested here; none of their values are
                 ' carried over. The fixed values below are applied on top of the defaults.
                 If OldSettings Is Nothing = False Then
-                    RServerSettings.OCRMode = -1
+                    RServerSettings.OCRMode = _ServerSettings._RServerOCRMode.Disabled
                     RServerSettings.TimeFrom = New TimeSpan(23, 0, 0)
                     RServerSettings.TimeTo = New TimeSpan(7, 0, 0)
-                    RServerSettings.TimeMode = 0
+                    RServerSettings.TimeMode = _ServerSettings._RServerTimeMode.AllTime
                     RServerSettings.OCRMaxNumThreads = 5
                     RServerSettings.ARMaxNumThreads = 1
-                    RServerSettings.ARMode = -1
+                    RServerSettings.ARMode = _ServerSettings._RServerARMode.Disabled
 
                 End If
 
