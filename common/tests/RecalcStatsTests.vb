@@ -3,7 +3,7 @@ Imports System.Runtime.Serialization
 
 ''' <summary>
 ''' Runs against the SQL Server stand-in in stubs/sqlserver (started by .ci/run), on a fresh copy
-''' of 001_common/sql/schema.sql.
+''' of common/sql/schema.sql.
 ''' </summary>
 Public Class RecalcStatsTests
     Implements IDisposable
